@@ -93,7 +93,7 @@ Partial Class 储值卡充值
         Me.lblczje.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblczje.Location = New System.Drawing.Point(249, 146)
         Me.lblczje.Name = "lblczje"
-        Me.lblczje.Size = New System.Drawing.Size(76, 12)
+        Me.lblczje.Size = New System.Drawing.Size(76, 16)
         Me.lblczje.TabIndex = 14
         Me.lblczje.Text = "充值金额"
         '
