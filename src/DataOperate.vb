@@ -31,26 +31,22 @@ Namespace Global
         ''' error's text.
         ''' </summary>
         Public Function SaveData(ByVal ds As DataSet, ByVal name As String) As String
-            Using conn As New NpgsqlConnection(connectionString)
-                conn.Open()
-                Using tran As NpgsqlTransaction = conn.BeginTransaction()
-                    Try
+            Try
+                Using conn As New NpgsqlConnection(connectionString)
+                    conn.Open()
+                    Using tran As NpgsqlTransaction = conn.BeginTransaction()
                         For Each dt As DataTable In ds.Tables
-                            Using da As New NpgsqlDataAdapter("select * from " & dt.TableName, conn)
-                                da.SelectCommand.Transaction = tran
-                                Using cb As New NpgsqlCommandBuilder(da)
-                                    da.Update(dt)
-                                End Using
+                            Using da As New NpgsqlDataAdapter("select * from " & dt.TableName, conn), cb As New NpgsqlCommandBuilder(da)
+                                da.Update(dt)
                             End Using
                         Next
                         tran.Commit()
-                    Catch ex As Exception
-                        tran.Rollback()
-                        Return name & "保存失败：" & ex.Message
-                    End Try
+                    End Using
                 End Using
-            End Using
-            Return "成功更新"
+                Return "成功更新"
+            Catch ex As Exception
+                Return name & "保存失败：" & ex.Message
+            End Try
         End Function
 
     End Class
