@@ -61,7 +61,7 @@ Public Class 储值卡充值
             Dim drv As DataRowView = CType(myCurManager.Current, DataRowView)
             drv.BeginEdit()
             ' Depends on Option Strict Off: the text is converted and added to the balance.
-            ' Button2_Click has already checked it with IsNumeric.
+            ' BtnCZ_Click has already checked it with IsNumeric.
             drv("金额") += jine2.Text
             drv("操作员") = userName
             drv.EndEdit()
@@ -132,7 +132,7 @@ Public Class 储值卡充值
     ''' </summary>
     Public bCZ As Boolean = True '是否是充值，否则是查询
 
-    Private Sub 会员管理_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub 储值卡充值_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If datOp Is Nothing Then datOp = New DataOperate
 
@@ -171,7 +171,7 @@ Public Class 储值卡充值
         Me.Close()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCZ.Click
+    Private Sub BtnCZ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCZ.Click
 
         If Not IsNumeric(jine2.Text) Then
             MessageBox.Show("请输入数值")
