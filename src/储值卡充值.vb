@@ -15,15 +15,15 @@ Public Class 储值卡充值
     Public datOp As DataOperate
     Public WithEvents myCurManager As CurrencyManager
     Public Overridable Function columnStyle(ByVal mapName As String, ByVal headText As String, ByVal width As Integer) As myContrl.DataGridColumnTextBox
-        Dim nameCol As New myContrl.DataGridColumnTextBox
-        With nameCol
+        Dim textColumn As New myContrl.DataGridColumnTextBox
+        With textColumn
             .MappingName = mapName
             .HeaderText = headText
             .Alignment = HorizontalAlignment.Center
             .Width = width
             .rowbSelect = True
         End With
-        Return nameCol
+        Return textColumn
     End Function
 
     ''' <summary>
@@ -34,12 +34,12 @@ Public Class 储值卡充值
         ts1.MappingName = tableName
         Dim fieldNames As String() = fields.Split(",")
         Dim widthList As String() = widths.Split(",")
-        Dim names(fieldNames.Length) As myContrl.DataGridColumnTextBox
+        Dim columns(fieldNames.Length) As myContrl.DataGridColumnTextBox
         Dim i As Integer
         For i = 0 To fieldNames.Length - 1
-            names(i) = columnStyle(fieldNames(i), fieldNames(i), CInt(widthList(i)))
-            names(i).NullText = ""
-            ts1.GridColumnStyles.Add(names(i))
+            columns(i) = columnStyle(fieldNames(i), fieldNames(i), CInt(widthList(i)))
+            columns(i).NullText = ""
+            ts1.GridColumnStyles.Add(columns(i))
         Next
         Return ts1
 
