@@ -107,7 +107,7 @@ Public Class 储值卡充值
         End If
         ds = datOp.GetDataUnion("czk_储值卡", "select * from czk_储值卡 " & filterStr())
         DataGrid1.DataSource = ds.Tables("czk_储值卡")
-        Dim dt As DataTable = CType(DataGrid1.DataSource, DataTable)
+        Dim dt As DataTable = ds.Tables("czk_储值卡")
         ' Throws if the query returns two rows with the same 卡号.
         dt.Columns("卡号").Unique = True
         dt.DefaultView.AllowNew = False
@@ -152,11 +152,11 @@ Public Class 储值卡充值
         ' 1<>1 matches no rows. It loads the table layout so the grid has its columns before any
         ' search.
         ds = datOp.GetDataUnion("czk_储值卡", "select * from czk_储值卡 where 1<>1")
-        Dim column As DataGridColumnTextBox = (CType(DataGrid1.TableStyles("czk_储值卡").GridColumnStyles("登记日期"), DataGridColumnTextBox))
-        column.format = "yyyy-MM-dd HH:mm:ss"
+        Dim column As DataGridColumnTextBox = CType(DataGrid1.TableStyles("czk_储值卡").GridColumnStyles("登记日期"), DataGridColumnTextBox)
+        column.Format = "yyyy-MM-dd HH:mm:ss"
 
         DataGrid1.DataSource = ds.Tables("czk_储值卡")
-        Dim dt As DataTable = CType(DataGrid1.DataSource, DataTable)
+        Dim dt As DataTable = ds.Tables("czk_储值卡")
         dt.Columns("卡号").Unique = True
         dt.DefaultView.AllowNew = False
         myCurManager = CType(Me.BindingContext(dt), CurrencyManager)
